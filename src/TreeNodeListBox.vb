@@ -321,6 +321,12 @@ Public Class TreeNodeListBox
         End If
     End Sub
 
+    Private Sub m_TreeView_AfterSelect(ByVal sender As Object, ByVal e As System.Windows.Forms.TreeViewEventArgs) Handles m_TreeView.AfterSelect
+        If m_InternSelection = False Then
+            Invalidate()
+        End If
+    End Sub
+
     Private Sub SetScrollBar()
         ' Restores the caller's flag afterwards, so a caller that already set it keeps it.
         Dim wasinternscrolling As Boolean = m_InternScrolling
