@@ -176,6 +176,7 @@ Public Class TreeNodeListBoxList
             m_Width = value
             Dim G As Graphics = m_Box.CreateGraphics
             Me.Recalculate(G)
+            G.Dispose()
         End Set
     End Property
 
@@ -210,6 +211,7 @@ Public Class TreeNodeListBox
         Next
         Dim G As Graphics = CreateGraphics()
         m_Items.Recalculate(G)
+        G.Dispose()
         SetScrollBar()
         ' Scrolls the selected tree node to the top of the view, capped at the last reachable
         ' position. With content 500, control 200 and item top 450, the value is 300.
