@@ -97,14 +97,14 @@ Public Class TreeNodeListBoxItem
     End Function
 
     Public Sub Draw(ByVal g As Graphics, ByVal IL As ImageList, ByVal Bounds As Rectangle, ByVal Ft As Font)
-        Dim Br As SolidBrush
+        Dim Br As Brush
         If m_Node.IsSelected Then
-            Br = DirectCast(SystemBrushes.HighlightText, SolidBrush)
+            Br = SystemBrushes.HighlightText
             ' The highlight starts at x = 0 and uses the height stored by CalculateHeight, not
             ' the Bounds height.
             g.FillRectangle(SystemBrushes.Highlight, New Rectangle(0, Bounds.Top, Bounds.Width, m_Height))
         Else
-            Br = DirectCast(Brushes.Black, SolidBrush)
+            Br = Brushes.Black
         End If
         If IL IsNot Nothing Then
             IL.Draw(g, Bounds.Left + 1, Bounds.Top, m_Node.ImageIndex)
@@ -231,9 +231,6 @@ Public Class TreeNodeListBox
     Public Sub New()
         MyBase.New()
 
-        m_InternScrolling = False
-        m_InternSelection = False
-
         'This call is required by the Component Designer.
         InitializeComponent()
         m_VBar = New VScrollBar()
@@ -340,9 +337,8 @@ Public Class TreeNodeListBox
             ' height, the thumb reflects the visible share of the content.
             m_VBar.LargeChange = Height
             m_VBar.Maximum = m_Items.Height
-            Dim cc As Object = m_Items.Height() - Height
             ' Keeps the offset within range after the content shrinks or the control grows.
-            m_VBar.Value = Math.Min(m_VBar.Value, cc)
+            m_VBar.Value = Math.Min(m_VBar.Value, cmax)
         Else
             m_VBar.Enabled = False
             m_VBar.Value = 0
