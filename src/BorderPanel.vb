@@ -12,7 +12,6 @@ Public Class BorderPanel
 
     Protected Overrides Sub OnPaint(ByVal e As System.Windows.Forms.PaintEventArgs)
         MyBase.OnPaint(e)
-        'Now-to-be-Painted Border Part
         ControlPaint.DrawVisualStyleBorder(e.Graphics, New Rectangle(0, 0, Width - 1, Height - 1))
     End Sub
 End Class

@@ -16,9 +16,8 @@ Public Class Form1
         XMLDoc.Load(XMLReader)
         XMLReader.Close()
         'Eigentliches TreeView erzeugen. Daten auswerten und eintragen.
-        Dim XMLNode1 As XmlNode = XMLDoc.DocumentElement
         TreeView1.BeginUpdate()
-        For Each XMLNode As XmlNode In XMLNode1.ChildNodes
+        For Each XMLNode As XmlNode In XMLDoc.DocumentElement.ChildNodes
             ' Every child must be an element with an integer "I" (0 to 6, the ImageList range) and
             ' a "T"; a comment node has no attributes and throws.
             Dim Bild As Integer = CType(XMLNode.Attributes("I").Value, Integer)
